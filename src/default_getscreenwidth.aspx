@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" ViewStateEncryptionMode="Always" CodeFile="default_getscreenwidth.aspx.vb" Inherits="hosts_default_getscreenwidth" %>
+<%@ Page Language="VB" AutoEventWireup="false" ViewStateEncryptionMode="Always" CodeBehind="default_getscreenwidth.aspx.vb" Inherits="hosts_default_getscreenwidth" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 
